@@ -120,7 +120,7 @@ Public Class frmCtrlCreatePDF
         ' WriteProtokoll draws in millimetres.
         g.PageUnit = Drawing.GraphicsUnit.Millimeter
 
-        ActPage = Me.mProt.WriteProtokoll(g)
+        Me.mProt.WriteProtokoll(g)
         ' A positive status requests another page. Zero or a negative value ends the job.
         If Me.mProt.AktProtStatus > 0 Then
             e.HasMorePages = True
