@@ -741,14 +741,14 @@ konvFehl:
             geoBrPun = ValFort(txtGeoB.Text)
             geoLaPun = ValFort(txtGeoL.Text)
 
-            Call gKT.BISPPUN1(1, hoeGit(1), geoBrPun, geoLaPun, bgh2, CodeNTV2)
+            Call gKT.BISPPUN1(1, hoeGit(0), geoBrPun, geoLaPun, bgh2, CodeNTV2)
 
             ' When the first routine returns code 8, the point is computed again with BILIPUN1.
             ' Its height and code replace the first ones.
-            If CodeNTV2 = 8 Then Call gKT.BILIPUN1(1, hoeGit(1), geoBrPun, geoLaPun, bgh2, CodeNTV2)
+            If CodeNTV2 = 8 Then Call gKT.BILIPUN1(1, hoeGit(0), geoBrPun, geoLaPun, bgh2, CodeNTV2)
 
-            Call gKT.BISPPUN1(2, einGit(1), geoBrPun, geoLaPun, bgh1, CodeBKG)
-            If CodeBKG = 8 Then Call gKT.BILIPUN1(2, einGit(1), geoBrPun, geoLaPun, bgh1, CodeBKG)
+            Call gKT.BISPPUN1(2, einGit(0), geoBrPun, geoLaPun, bgh1, CodeBKG)
+            If CodeBKG = 8 Then Call gKT.BILIPUN1(2, einGit(0), geoBrPun, geoLaPun, bgh1, CodeBKG)
 
             ' Only the code for the output file is shown. CodeBKG is not displayed.
             ShowResults2(FormatFort(bgh1, "##0.0000", ""), FormatFort(bgh2, "##0.0000", ""), FormatFort(CodeNTV2, "#0", ""))

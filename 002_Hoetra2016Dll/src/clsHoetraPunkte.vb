@@ -146,13 +146,13 @@ Public Class clsHoetraPunkte
                     neuer.HSrcStr = charList(i)
                     i += 1
                 End If
-                neuer.DH = charList(i)
+                neuer.DH = ChangePunktToKomma(charList(i))
                 ' The target height is read only when the source height is non-blank. The writer
                 ' leaves that column empty otherwise.
                 If bFileWithHoehe Then
                     If Trim(neuer.HSrcStr) <> "" Then
                         i += 1
-                        neuer.HDest = charList(i)
+                        neuer.HDest = ChangePunktToKomma(charList(i))
                     End If
 
 

@@ -16,14 +16,14 @@ Public Class ClsNTV2
     ''' first element. BerechnePunkt throws if IniGitter has not filled this array.
     ''' </summary>
     Private Property HoeGit As Single()
-    Private ReadOnly mBrMin As Double
-    Private ReadOnly mLeMin As Double
-    Private ReadOnly mBrMax As Double
-    Private ReadOnly mLeMax As Double
-    Private ReadOnly mBrInt As Double
-    Private ReadOnly mLeInt As Double
-    Private ReadOnly mBezSysStart As String = New String(Chr(0), 8)
-    Private ReadOnly mBezSysZiel As String = New String(Chr(0), 8)
+    Private mBrMin As Double
+    Private mLeMin As Double
+    Private mBrMax As Double
+    Private mLeMax As Double
+    Private mBrInt As Double
+    Private mLeInt As Double
+    Private mBezSysStart As String = New String(Chr(0), 8)
+    Private mBezSysZiel As String = New String(Chr(0), 8)
 
     Public Const ERR_8 As String = "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM DEFINIERTEN BEREICH DES GITTERS "
     Public Const ERR_9 As String = "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM RAHMEN DES GITTERS"
