@@ -179,15 +179,6 @@ Public Class ClsOptPrg
         "WritePrivateProfileStringA" (ByVal lpSelectionName As String, _
         ByVal lpKeyName As String, ByVal lpString As String, _
         ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' Declare without a Unicode modifier marshals strings as ANSI, matching the "A" entry points.
-    ''' Characters outside the system ANSI code page do not come through.
-    ''' </summary>
-    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias _
-        "GetPrivateProfileStringA" (ByVal lpSectionName As String, _
-        ByVal lpKeyName As String, ByVal lpDefault As String, _
-        ByVal lpReturnedString As String, ByVal nSize As Integer, _
-        ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' Reads section HOETRA of Filename into the fields. Returns Nothing when there is nothing to
