@@ -91,8 +91,9 @@ Public Class ClsKoordtrans
         End Try
 
         Dim Zahl = Function(Key As String) If(Werte.ContainsKey(Key), BitConverter.ToDouble(Werte(Key), 0), 0.0)
+        Dim Ganz = Function(Key As String) If(Werte.ContainsKey(Key), BitConverter.ToInt32(Werte(Key), 0), 0)
         Dim Wort = Function(Key As String) If(Werte.ContainsKey(Key), Text.Encoding.ASCII.GetString(Werte(Key)), "")
-        If Wort("GS_TYPE") <> "SECONDS " Or BitConverter.ToInt32(Werte("NUM_FILE"), 0) <> 1 Then
+        If Wort("GS_TYPE") <> "SECONDS " Or Ganz("NUM_FILE") <> 1 Then
             Kennung = 12
             Fehlsatz = Array.IndexOf(Werte.Keys.ToArray, If(Wort("GS_TYPE") <> "SECONDS ", "GS_TYPE", "NUM_FILE")) + 1
             Return
@@ -100,7 +101,7 @@ Public Class ClsKoordtrans
         Dim g As New Gitter With {.Datei = Datei, .DatenStart = Werte.Count * SATZ,
             .BrMin = Zahl("S_LAT") / 3600, .BrMax = Zahl("N_LAT") / 3600, .BrInt = Zahl("LAT_INC") / 3600,
             .LeMin = -Zahl("W_LONG") / 3600, .LeMax = -Zahl("E_LONG") / 3600, .LeInt = Zahl("LONG_INC") / 3600}
-        Anzahl = BitConverter.ToInt32(Werte("GS_COUNT"), 0)
+        Anzahl = Ganz("GS_COUNT")
         If g.BrInt <= 0 Or g.LeInt <= 0 Or g.BrMax < g.BrMin Or g.LeMax < g.LeMin Then
             Kennung = 11
             Fehlsatz = Werte.Count
