@@ -114,7 +114,14 @@ Public Class ClsKoordtrans
             Return
         End If
         Dim EndeSatz As Long = g.DatenStart + CLng(Anzahl) * SATZ
-        If Laenge < EndeSatz + SATZ OrElse Text.Encoding.ASCII.GetString(File.ReadAllBytes(Datei), EndeSatz, 3) <> "END" Then
+        Dim Ende(2) As Byte
+        If Laenge >= EndeSatz + SATZ Then
+            Using f As FileStream = File.OpenRead(Datei)
+                f.Position = EndeSatz
+                f.Read(Ende, 0, 3)
+            End Using
+        End If
+        If Text.Encoding.ASCII.GetString(Ende) <> "END" Then
             Kennung = 13
             Fehlsatz = Werte.Count + Anzahl + 1
             Return
