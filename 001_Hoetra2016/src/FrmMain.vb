@@ -433,10 +433,11 @@ Public Class FrmMain
         Dim mFilePath As String
 
         mFilePath = Application.StartupPath & "\" & Application.ProductName & "Dokumentation.pdf"
-        ' The handler covers errors from Shell starting explorer.
+        ' The handler covers errors from Shell starting explorer. The path is quoted, since it may
+        ' hold spaces.
         On Error GoTo L0
 
-        Shell("explorer " & mFilePath, vbMaximizedFocus)
+        Shell("explorer """ & mFilePath & """", vbMaximizedFocus)
         Exit Sub
 L0:
         MsgBox("Datei " & mFilePath & " konnte nicht geladen werden")
