@@ -221,8 +221,7 @@ Public Class FrmBKG_2_NTV
                     cmdAbbruch.Text = "Fertig"
 
                     'Test:
-                    LeseTest()
-                    cmdUmrechnen.Enabled = True
+                    cmdUmrechnen.Enabled = LeseTest()
                 End If
             End If
 
@@ -313,9 +312,8 @@ Public Class FrmBKG_2_NTV
         iKon = 0
 
 konvFehl:
-        ' The handler is switched off here, so errors while writing records are no longer routed
-        ' to konvFehl.
-        On Error GoTo 0
+        ' From here on errors while writing records go to schreibFehl, which closes the file.
+        On Error GoTo schreibFehl
 
         If iKon = 1 Then
             MessageBox.Show("NTv2-Gitterdatei: " & vbCrLf & strFileNTV & vbCrLf & "kann nicht geöffnet werden", "BKG_2_NTV", MessageBoxButtons.OK)
@@ -379,6 +377,13 @@ konvFehl:
         writer.Dispose()
         fileGiP.Close()
         fileGiP.Dispose()
+        Exit Sub
+
+schreibFehl:
+        ' The file is closed before the error goes on to the caller.
+        writer.Close()
+        fileGiP.Close()
+        Throw Err.GetException()
 
     End Sub
 
@@ -590,7 +595,10 @@ konvFehl:
 
     End Sub
 
-    Private Sub LeseTest()
+    ''' <summary>
+    ''' Reads the written file back. Returns False, after showing the error, when it can't be read.
+    ''' </summary>
+    Private Function LeseTest() As Boolean
 
         Dim dbrvon As Double
         Dim dlevon As Double
@@ -620,6 +628,11 @@ konvFehl:
                           , tok, Len(tok), mod_model, Len(mod_model) _
                           , iModell, error_ausg)
 
+        ' BINTBANA returns its error code in iModell and the faulty record in error_ausg.
+        If iModell <> 0 Then
+            MessageBox.Show("NTv2-Gitterdatei: " & vbCrLf & txtNTVaus.Text & vbCrLf & "Fehler in Satz Nr." & Str(error_ausg) & ": " & GetErrStrByKey(iModell), "BKG_2_NTV")
+            Return False
+        End If
 
         ReDim hoeGit(iAnzMod)
 
@@ -632,8 +645,9 @@ konvFehl:
         'Transformation einzelner Punkte
         Schwellenwert = 999999
         Call gKT.BINTPSEU(1, Schwellenwert, 0, iModell)
+        Return True
 
-    End Sub
+    End Function
 
     Private Sub ShowResults(ByVal strlemin As String, ByVal strlemax As String, ByVal strbrmin As String, ByVal strbrmax As String, ByVal strbrint As String, ByVal strleint As String)
 
@@ -871,6 +885,9 @@ konvFehl:
 
         Catch ex As Exception
             Meld = vbCrLf & ex.Message
+            ' Closes what was opened; a number that is not open is passed over.
+            FileClose(BKGNo)
+            If OutNo > 0 Then FileClose(OutNo)
         End Try
 
         If Meld <> "" Then

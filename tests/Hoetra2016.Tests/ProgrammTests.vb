@@ -160,6 +160,11 @@ Public Class ProgrammTests
         Dim Ntv As New ClsNTV2
         Assert.Equal("", Ntv.IniGitter(Frm.txtNTVaus.Text))
         Assert.Equal("DHHN2016", Ntv.SystemZiel.Trim)
+
+        ' "ö" takes two bytes and shifts the header, so the written file can't be read back.
+        Frm.txtSystemStart.Text = "Höhe92"
+        Assert.Contains("Fehler in Satz Nr.", Meldungen(Sub() Klicke(Frm, "CmdStart_Click")).Single)
+        Assert.False(Frm.cmdUmrechnen.Enabled)
     End Sub
 
     <Fact>
