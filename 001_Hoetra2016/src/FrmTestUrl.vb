@@ -13,6 +13,7 @@ Public Class FrmTestUrl
     Dim mUrlKarte As Object = "http://www.wms.nrw.de/geobasis/wms_nw_dtk?REQUEST=GetMap&VERSION=1.1.1&SERVICE=WMS&LAYERS=nw_dtk_col&SRS=EPSG:25832&FORMAT=image/jpeg&WIDTH=654&HEIGHT=654&BBOX=410637,5677281,411137,5677781&TRANSPARENT=TRUE&STYLES="
     Dim mIsKarte As Boolean = False
     Dim mImgKarte As Bitmap = Nothing
+    Dim mStrmKarte As Stream = Nothing
     Private Function CreateURLPara() As String
         Dim s As String = ""
         s = "3417900001;32476176.928;5816575.451; 39.983;"
@@ -34,6 +35,7 @@ Public Class FrmTestUrl
                 If Zeile Is Nothing Then Exit Do
                 Erg = Erg & Zeile & vbCrLf
             Loop
+            reader.Close()
         Catch ex As Exception
             ' Errors come back as message text, so callers cannot tell them from a reply.
             Erg = ex.Message
@@ -57,6 +59,7 @@ Public Class FrmTestUrl
                     If Zeile Is Nothing Then Exit Do
                     Erg = Erg & Zeile & vbCrLf
                 Loop
+                reader.Close()
             End If
         Catch ex As Exception
             Erg = ex.Message
@@ -65,11 +68,15 @@ Public Class FrmTestUrl
     End Function
     ' Anzeigen der Karte aus einem Stream
     Private Function ImgKarteFromStream(ByVal s As System.IO.Stream) As Integer
-        ' Only one map bitmap is held; the previous one is released before a new one is decoded.
+        ' Only one map bitmap is held; the previous one and its stream are released, and taken
+        ' from the picture box, before a new one is decoded.
         If mImgKarte IsNot Nothing Then
+            Pic1.Image = Nothing
             mImgKarte.Dispose()
             mImgKarte = Nothing
         End If
+        If mStrmKarte IsNot Nothing Then mStrmKarte.Close()
+        mStrmKarte = s
         Try
             ' GDI+ may read from the stream for as long as the image lives, so the stream must
             ' stay open while the map is shown.

@@ -3,7 +3,8 @@ Module MusterHoetra2016
     Public Sub b()
         Dim connectString As String = "C:\TestHoetra2016\Hoetra2016.gsb"
         Dim GitterHoetra As New Hoetra2016Dll.ClsNTV2
-        ' An empty return means the grid was read; only then is a point calculated.
+        ' An empty return means the grid was read; only then is a point calculated, else the
+        ' error text is shown.
         Dim sTmp As String = GitterHoetra.IniGitter(connectString)
         If sTmp = "" Then
             Dim Lon As Double = 51.1
@@ -16,6 +17,8 @@ Module MusterHoetra2016
             Else
                 MessageBox.Show("Der Shiftwert beträgt " & Shift.ToString)
             End If
+        Else
+            MessageBox.Show("Fehler: " & sTmp)
         End If
     End Sub
 End Module
