@@ -668,6 +668,7 @@ Public Class clsHoetraProtokoll
             mAktProtstatus = mProtmodus
             If mAktProtstatus = 0 Then mAktProtstatus = mAktProtstatus Xor PROT_KEINEFREIGABE
             mIdxAktSeite = 0
+            mIdxFFPunkt = 0
         End Set
     End Property
 
@@ -779,8 +780,9 @@ Public Class clsHoetraProtokoll
 
         ' Mode 0 marks every page as test output.
         If mProtmodus = 0 Then
-            Dim mFontaAI14 As New Font("Arial", 20)
-            graph.DrawString("Testausgabe", mFontaAI14, Brushes.Red, 75, 35)
+            Using mFontaAI14 As New Font("Arial", 20)
+                graph.DrawString("Testausgabe", mFontaAI14, Brushes.Red, 75, 35)
+            End Using
         End If
 
         ' The first page carries no number. The printed number is index + 1, so index 1 prints

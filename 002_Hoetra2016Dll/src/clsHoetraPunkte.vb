@@ -135,8 +135,12 @@ Public Class clsHoetraPunkte
 
 
             charList = modFB712EngTools.TokensToArrayList2(zeile, ";")
+            ' With heights, DH follows the source height, and a non-blank source height also needs
+            ' the target height.
+            Dim nSpalten As Integer = 3
+            If bFileWithHoehe AndAlso charList.Count > 3 Then nSpalten = If(Trim(charList(3)) <> "", 5, 4)
 
-            If charList.Count > 3 Then
+            If charList.Count > nSpalten Then
 
                 neuer.PKZ = charList(0)
                 neuer.YStr = charList(1)
@@ -255,7 +259,12 @@ Public Class clsHoetraPunkte
             lineNo += 1
             ' Result lines are trimmed before parsing, unlike lines read by ReadFromFile.
             zeile = Trim(LineInput(nFile))
-            rErr = AddPunktResult(zeile, bFileWithHoehe)
+            ' A line that can't be read, such as a value that is no number, is listed as faulty.
+            Try
+                rErr = AddPunktResult(zeile, bFileWithHoehe)
+            Catch ex As Exception
+                rErr = New clsErrCol(ex.Message)
+            End Try
             If rErr IsNot Nothing Then
                 rErr.Name = "Fehler in Zeile " & lineNo
                 Result.Add(rErr)

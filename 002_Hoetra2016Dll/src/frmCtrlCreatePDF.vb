@@ -96,9 +96,9 @@ Public Class frmCtrlCreatePDF
             Me.PrintDoc.PrinterSettings.PrinterName = Me.mPrintProfil
             If PrintDoc.PrinterSettings.IsValid Then
                 Me.PrintDoc.DocumentName = filetemp
-                ' The printer output goes to the protocol's own file name.
+                ' The printer output goes beside the protocol's file, under its name with the suffix .ps.
                 Me.PrintDoc.PrinterSettings.PrintToFile = True
-                Me.PrintDoc.PrinterSettings.PrintFileName = mProt.Filename
+                Me.PrintDoc.PrinterSettings.PrintFileName = Path.Combine(pfad, filetemp & SUFFIX_PS)
                 Me.PrintDoc.Print()
             Else
                 PDFCreate.AddString("Druckertreiber '" & mPrintProfil & "' nicht gefunden")

@@ -45,9 +45,14 @@ Public Class BibliothekTests
 
     <Fact>
     Public Sub Ergebnisdatei_ZurueckGelesen()
-        Dim Datei As String = NeueDatei("lesen.txt", "* Kopf" & vbLf & ZEILE & ";0.027;100.527" & vbLf & "P2;1;2;;0.025;" & vbLf & "P3;1;2" & vbLf)
+        Dim Datei As String = NeueDatei("lesen.txt", "* Kopf" & vbLf & ZEILE & ";0.027;100.527" & vbLf & "P2;1;2;;0.025;" & vbLf & "P3;1;2" & vbLf &
+                                        "P4;1;2;100.5" & vbLf & "P5;1;2;100.5;0.027" & vbLf)
         Dim Liste As New clsHoetraPunkte
-        Assert.Contains("Fehler in Zeile 4", Liste.ReadResultsFromFile(Datei, True, True).GetStringAll)
+        Dim Text As String = Liste.ReadResultsFromFile(Datei, True, True).GetStringAll
+        ' A line without DH, or with a source height but no target height, is a faulty line.
+        Assert.Contains("Fehler in Zeile 4", Text)
+        Assert.Contains("Fehler in Zeile 5", Text)
+        Assert.Contains("Fehler in Zeile 6", Text)
         Assert.True(Liste(0).IsOnlyComment)
         Assert.Equal({0.027, 100.527, 0.025}, {Liste(1).DH, Liste(1).HDest, Liste(2).DH})
     End Sub
@@ -68,7 +73,29 @@ Public Class BibliothekTests
             Assert.Equal({1, clsHoetraProtokoll.PROT_RESULT, 29}, {Prot.Seite, Prot.AktProtStatus, Prot.ErsterPunktFolgeseite})
             Prot.WriteProtokoll(g)
             Assert.Equal({2, 0}, {Prot.Seite, Prot.AktProtStatus})
+
+            ' Printed again, the table starts anew at the first point.
+            Prot.Protmodus = clsHoetraProtokoll.PROT_RESULT
+            Prot.WriteProtokoll(g)
+            Assert.Equal({1, clsHoetraProtokoll.PROT_RESULT, 29}, {Prot.Seite, Prot.AktProtStatus, Prot.ErsterPunktFolgeseite})
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Protokoll_AlsDateiNebenDemProtokoll()
+        Dim Prj As New ClsHoetraProjekt
+        Assert.Null(Prj.BerechneMulti(Gitter, NeueDatei("pdf.txt", ZEILE & vbLf), True, ";"))
+        Prj.Prot.Projekt = Prj
+        Prj.Prot.Protmodus = clsHoetraProtokoll.GetStandardProtmodus
+        Prj.Prot.Filename = NeueDatei("Protokoll.pdf", "alt")
+        Dim Ps As String = NeueDatei("Protokoll.ps")
+        ' The print profile's printer is the CUPS queue of stubs/printer/pdfcreator.sh.
+        Using Ausgabe As New frmCtrlCreatePDF With {.Protokoll = Prj.Prot, .PrintModus = frmCtrlCreatePDF.PRINTMODUS_PDF, .PrintProfil = New ClsOptPrg().PrintProfil}
+            Ausgabe.ShowDialog()
+            Assert.Null(Ausgabe.ErrCol)
+        End Using
+        Assert.Equal("alt", IO.File.ReadAllText(Prj.Prot.Filename))
+        Assert.StartsWith("%!PS", IO.File.ReadAllText(Ps))
     End Sub
 
     <Fact>
