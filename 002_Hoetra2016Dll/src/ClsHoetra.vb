@@ -182,16 +182,15 @@ Public Class ClsHoetraProjekt
     Private Function BerechneMS(ByVal FileGitter As String, ByVal bIsUTM As Boolean) As clsErrCol
         Dim Err As clsErrCol
         Dim Rtn As String
-        Dim pZerlegter0 As New clsErrCol
+        Dim ErrCol As New clsErrCol
         Dim objPkt As ClsHoetraPunkt
-        Dim YGK As Double
-        Dim XGK As Double
-        Const SYSTEM_GK As Integer = 1
+        Dim BrPun As Double
+        Dim LePun As Double
         Const SYSTEM_UTM As Integer = 4
         Const ZONEWESTEN As Integer = 2
         Dim ZoneUTM As Integer
         Dim Cntr As Integer
-        Dim ZirkelCntr As Integer = 0
+        Dim MeldCntr As Integer = 0
         Dim SystemGK As Integer = 1
 
         ' The points are checked before the grid is loaded, so invalid input returns without
@@ -199,14 +198,14 @@ Public Class ClsHoetraProjekt
         Err = mPunkte.CheckPunktInfos(bIsUTM)
 
         If Err IsNot Nothing Then
-            pZerlegter0.Add(Err)
-            Return pZerlegter0
+            ErrCol.Add(Err)
+            Return ErrCol
         End If
 
         Rtn = mNTV2.IniGitter(FileGitter)
         If Rtn <> "" Then
-            pZerlegter0.AddString(Rtn)
-            Return pZerlegter0
+            ErrCol.AddString(Rtn)
+            Return ErrCol
         End If
 
         ' The UTM system is defined once before the loop, and the per-point GKOGEG calls use
@@ -219,14 +218,14 @@ Public Class ClsHoetraProjekt
             objPkt = mPunkte(icntr)
             ' Comment-only entries stay in the list but are never computed.
             If Not objPkt.IsOnlyComment Then
-                YGK = objPkt.Y
-                XGK = objPkt.X
+                BrPun = objPkt.Y
+                LePun = objPkt.X
                 If bIsUTM Then
                     'Noch auf Brauchbarkeit prüfen, was da alles an Fehler zurückkommen kann
-                    gKT.GKOGEG(SystemGK, objPkt.Y, objPkt.X, YGK, XGK, ZoneUTM)
+                    gKT.GKOGEG(SystemGK, objPkt.Y, objPkt.X, BrPun, LePun, ZoneUTM)
                 End If
-                ' BerechnePunkt gets YGK/XGK, which equal the input Y/X when bIsUTM is False.
-                Rtn = mNTV2.BerechnePunkt(YGK, XGK, objPkt.DH)
+                ' Without UTM the input Y/X already are latitude and longitude.
+                Rtn = mNTV2.BerechnePunkt(BrPun, LePun, objPkt.DH)
                 'Rücktransformation auf Höhensysteme prüfen
                 If Rtn = "" Then
                     ' The reverse direction uses the grid value with opposite sign, e.g. DH 0.012
@@ -240,32 +239,32 @@ Public Class ClsHoetraProjekt
                         objPkt.HDest = objPkt.HSrc + objPkt.DH
                     End If
 
-                ElseIf Rtn <> "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM DEFINIERTEN BEREICH DES GITTERS " And Rtn <> "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM RAHMEN DES GITTERS" Then
-                    pZerlegter0.AddString("Fehler bei Punkt " & objPkt.PKZ & ": " & Rtn)
+                ElseIf Rtn <> ClsNTV2.ERR_8 And Rtn <> ClsNTV2.ERR_9 Then
+                    ErrCol.AddString("Fehler bei Punkt " & objPkt.PKZ & ": " & Rtn)
                 Else
                     ' Out-of-grid points are listed one by one up to 1000. The 1001st adds a
                     ' single suppression note, and later ones are only flagged.
-                    If ZirkelCntr < 1000 Then
-                        If Rtn = "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM DEFINIERTEN BEREICH DES GITTERS " Then
-                            pZerlegter0.AddString("ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM DEFINIERTEN BEREICH DES GITTERS : " & objPkt.PKZ, 0)
+                    If MeldCntr < 1000 Then
+                        If Rtn = ClsNTV2.ERR_8 Then
+                            ErrCol.AddString(ClsNTV2.ERR_8 & ": " & objPkt.PKZ, 0)
                         Else
-                            pZerlegter0.AddString("ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM RAHMEN DES GITTERS: " & objPkt.PKZ, 0)
+                            ErrCol.AddString(ClsNTV2.ERR_9 & ": " & objPkt.PKZ, 0)
                         End If
-                    ElseIf ZirkelCntr = 1000 Then
-                        pZerlegter0.AddString("")
-                        pZerlegter0.AddString("möglicherweise weitere Informationen vorhanden - aufgrund Maximalgrenze aber unterdrückt")
+                    ElseIf MeldCntr = 1000 Then
+                        ErrCol.AddString("")
+                        ErrCol.AddString("möglicherweise weitere Informationen vorhanden - aufgrund Maximalgrenze aber unterdrückt")
                     End If
                     ' The flag is set even when the message was suppressed.
                     objPkt.IsOutOfArea = True
-                    ZirkelCntr += 1
+                    MeldCntr += 1
                 End If
 
             End If
 
         Next
 
-        If pZerlegter0.Count = 0 Then pZerlegter0 = Nothing
-        Return pZerlegter0
+        If ErrCol.Count = 0 Then ErrCol = Nothing
+        Return ErrCol
 
     End Function
 
@@ -273,17 +272,17 @@ Public Class ClsHoetraProjekt
     ''' When reading FileIn reports errors, nothing is computed.
     ''' </summary>
     Function BerechneMulti(ByVal FileGitter As String, ByVal FileIn As String, ByVal bIsUTM As Boolean, ByVal Trennzeichen As String) As clsErrCol
-        Dim pZerlegter As clsErrCol
-        Dim pZerlegter0 As clsErrCol = Nothing
+        Dim ErrColAll As clsErrCol
+        Dim ErrCol As clsErrCol = Nothing
 
         'Einzelpunktliste
-        pZerlegter0 = mPunkte.ReadFromFile(FileIn, bIsUTM, Trennzeichen)
+        ErrCol = mPunkte.ReadFromFile(FileIn, bIsUTM, Trennzeichen)
 
-        If pZerlegter0 IsNot Nothing Then
-            Return pZerlegter0
+        If ErrCol IsNot Nothing Then
+            Return ErrCol
         End If
-        pZerlegter = BerechneMS(FileGitter, bIsUTM)
-        Return pZerlegter
+        ErrColAll = BerechneMS(FileGitter, bIsUTM)
+        Return ErrColAll
 
     End Function
     ''' <summary>
@@ -291,14 +290,14 @@ Public Class ClsHoetraProjekt
     ''' list it read at connect time.
     ''' </summary>
     Function BerechneMulti(ByVal FileGitter As String, ByVal rPunkte As clsHoetraPunkte) As clsErrCol
-        Dim pZerlegter As clsErrCol
+        Dim ErrColAll As clsErrCol
 
         'Punktliste
         mPunkte = rPunkte
 
-        pZerlegter = BerechneMS(FileGitter, mPunkte.IsUTM)
+        ErrColAll = BerechneMS(FileGitter, mPunkte.IsUTM)
 
-        Return pZerlegter
+        Return ErrColAll
     End Function
 
     ''' <summary>
@@ -310,31 +309,31 @@ Public Class ClsHoetraProjekt
                            ByVal WithPKZ As Boolean, Optional ByVal OffsetStreifen As String = "") As clsErrCol
 
     'Zeilenweise (mehrere) Punkte transformation von FileIn nach FileOut
-    Dim pZerlegter0 As clsErrCol = Nothing
-    Dim pZerlegter As clsErrCol
+    Dim ErrCol As clsErrCol = Nothing
+    Dim ErrColAll As clsErrCol
     Dim Cntr As Integer = 0
     Dim iFreeFileIn As Integer
     Dim iFreeFileOut As Integer
     Dim ErgebnisString As String
     Dim objPkt As ClsHoetraPunkt = Nothing
-    Dim IsCorrected As Boolean = False
+    Dim IsWithHoehe As Boolean = False
     Dim Rtn As String
     Dim SystemGK As Integer = 1
     Const SYSTEM_UTM As Integer = 4
     Const ZONEWESTEN As Integer = 2
     Dim ZoneUTM As Integer
-    Dim ZirkelCntr As Integer = 0
-    Dim YGK As Double
-    Dim XGK As Double
+    Dim MeldCntr As Integer = 0
+    Dim BrPun As Double
+    Dim LePun As Double
     Dim PKZCntr As Integer = 0
 
-    pZerlegter = New clsErrCol
+    ErrColAll = New clsErrCol
 
     ' The grid and input checks jump to close before any file is opened, and the close step
     ' tolerates that.
     Rtn = mNTV2.IniGitter(FileGitter)
     If Rtn <> "" Then
-        pZerlegter.AddString(Rtn)
+        ErrColAll.AddString(Rtn)
         GoTo close
     End If
 
@@ -343,7 +342,7 @@ Public Class ClsHoetraProjekt
     End If
 
     If File.Exists(FileIn) = False Then
-        pZerlegter.AddString("Datei " & FileIn & " nicht gefunden")
+        ErrColAll.AddString("Datei " & FileIn & " nicht gefunden")
         GoTo close
     End If
 
@@ -351,7 +350,7 @@ Public Class ClsHoetraProjekt
         iFreeFileIn = FreeFile()
         FileOpen(iFreeFileIn, FileIn, OpenMode.Input, OpenAccess.Read)
     Catch ex As Exception
-        pZerlegter.AddString("Fehler beim Öffnen: " & ex.Message)
+        ErrColAll.AddString("Fehler beim Öffnen: " & ex.Message)
         GoTo close
     End Try
 
@@ -391,7 +390,7 @@ Public Class ClsHoetraProjekt
 
 
     Catch ex As Exception
-        pZerlegter.AddString("Fehler beim Öffnen: " & ex.Message)
+        ErrColAll.AddString("Fehler beim Öffnen: " & ex.Message)
         GoTo close
     End Try
 
@@ -408,13 +407,13 @@ Public Class ClsHoetraProjekt
             If ParaOut = 0 And 1 = 0 Then GoTo Spule
             GoTo writeline
         End If
-        IsCorrected = False
-        pZerlegter0 = ClsHoetraPunkte.CreatePunktByRow(ErgebnisString, Trennzeichen, objPkt, WithPKZ, OffsetStreifen)
+        IsWithHoehe = False
+        ErrCol = ClsHoetraPunkte.CreatePunktByRow(ErgebnisString, Trennzeichen, objPkt, WithPKZ, OffsetStreifen)
 
         ' On a parse error the raw line is copied to the output, so it keeps its place.
-        If pZerlegter0 IsNot Nothing Then
-            pZerlegter0.Name = "Fehler in Zeile " & Cntr
-            pZerlegter.Add(pZerlegter0)
+        If ErrCol IsNot Nothing Then
+            ErrCol.Name = "Fehler in Zeile " & Cntr
+            ErrColAll.Add(ErrCol)
             GoTo writeline
         End If
 
@@ -427,14 +426,14 @@ Public Class ClsHoetraProjekt
 
             ' A point failing the check gets no output line. After more than 1000 such points the
             ' loop stops, and the rest of FileIn is neither read nor written.
-            pZerlegter0 = objPkt.CheckPunktInfos(bIsUtm)
-        If pZerlegter0 IsNot Nothing Then
-            pZerlegter0.Name = "Fehler bei Punkt " & objPkt.PKZ
-            pZerlegter.Add(pZerlegter0)
-            ZirkelCntr += 1
-            If ZirkelCntr > 1000 Then
-                pZerlegter.AddString("")
-                    pZerlegter.AddString("möglicherweise weitere Fehler vorhanden - aufgrund Maximalgrenze aber unterdrückt")
+            ErrCol = objPkt.CheckPunktInfos(bIsUtm)
+        If ErrCol IsNot Nothing Then
+            ErrCol.Name = "Fehler bei Punkt " & objPkt.PKZ
+            ErrColAll.Add(ErrCol)
+            MeldCntr += 1
+            If MeldCntr > 1000 Then
+                ErrColAll.AddString("")
+                    ErrColAll.AddString("möglicherweise weitere Fehler vorhanden - aufgrund Maximalgrenze aber unterdrückt")
                     Exit Do
             Else
                     GoTo Spule
@@ -442,18 +441,17 @@ Public Class ClsHoetraProjekt
 
         End If
 
-            ' IsCorrected tells WriteResult whether this row has a source height to convert.
             If objPkt.HSrcStr <> "" Then
-                IsCorrected = True
+                IsWithHoehe = True
             End If
 
-            YGK = objPkt.Y
-            XGK = objPkt.X
+            BrPun = objPkt.Y
+            LePun = objPkt.X
             If bIsUtm Then
-                gKT.GKOGEG(SystemGK, objPkt.Y, objPkt.X, YGK, XGK, ZoneUTM)
+                gKT.GKOGEG(SystemGK, objPkt.Y, objPkt.X, BrPun, LePun, ZoneUTM)
             End If
 
-            Rtn = mNTV2.BerechnePunkt(YGK, XGK, objPkt.DH)
+            Rtn = mNTV2.BerechnePunkt(BrPun, LePun, objPkt.DH)
 
             'Rücktransformation auf Höhensysteme prüfen
             If Rtn = "" Then
@@ -465,16 +463,16 @@ Public Class ClsHoetraProjekt
                     objPkt.HDest = objPkt.HSrc + objPkt.DH
 
                 End If
-            ElseIf Rtn <> "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM DEFINIERTEN BEREICH DES GITTERS " And Rtn <> "ZU INTERPOLIERENDER PUNKT LIEGT NICHT IM RAHMEN DES GITTERS" Then
+            ElseIf Rtn <> ClsNTV2.ERR_8 And Rtn <> ClsNTV2.ERR_9 Then
                 ' The error is recorded, but the row is still written.
-                pZerlegter.AddString("Fehler bei Punkt " & objPkt.PKZ & ": " & Rtn)
+                ErrColAll.AddString("Fehler bei Punkt " & objPkt.PKZ & ": " & Rtn)
             Else
                 ' In this mode out-of-grid rows produce no message, only the flag, so no 1000
                 ' limit applies.
                 objPkt.IsOutOfArea = True
 
             End If
-            ErgebnisString = objPkt.WriteResult(IsCorrected, Trennzeichen, WithPKZ, ParaOut)
+            ErgebnisString = objPkt.WriteResult(IsWithHoehe, Trennzeichen, WithPKZ, ParaOut)
 
 writeline:
         PrintLine(iFreeFileOut, ErgebnisString)
@@ -490,13 +488,13 @@ close:
         Catch
     End Try
 
-        If pZerlegter.Count = 0 Then
-            pZerlegter = Nothing
+        If ErrColAll.Count = 0 Then
+            ErrColAll = Nothing
         Else
-            pZerlegter.Name = "Fehler bei Auswertung der Datei " & FileIn
+            ErrColAll.Name = "Fehler bei Auswertung der Datei " & FileIn
         End If
 
-        Return pZerlegter
+        Return ErrColAll
     End Function
 
     ''' <summary>
@@ -704,7 +702,6 @@ Public Class clsHoetraProtokoll
     ''' </summary>
     Sub WriteProtokoll(ByRef graph As Graphics)
 
-        Dim Size = graph.MeasureString("Hoetra", mFont)
         ' Row height in page units, used by every table row.
         mZH = 7
         ' Reset so a page break from the previous page does not carry over.
@@ -780,8 +777,8 @@ Public Class clsHoetraProtokoll
 
         ' Mode 0 marks every page as test output.
         If mProtmodus = 0 Then
-            Using mFontaAI14 As New Font("Arial", 20)
-                graph.DrawString("Testausgabe", mFontaAI14, Brushes.Red, 75, 35)
+            Using FontTest As New Font("Arial", 20)
+                graph.DrawString("Testausgabe", FontTest, Brushes.Red, 75, 35)
             End Using
         End If
 
