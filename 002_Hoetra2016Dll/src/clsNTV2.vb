@@ -78,7 +78,7 @@ Public Class ClsNTV2
     ''' the first argument 1.
     ''' </summary>
     Public Function IniGitter(FileGitter As String) As String
-        Dim fehlsatz2 As Integer
+        Dim einheit As Integer
         Dim n As Long              ' anzahl gitterpunkte
         Dim xmin, ymin, xmax, ymax As Double
         '
@@ -86,13 +86,13 @@ Public Class ClsNTV2
         Dim indfehlsatz As Integer
 
         Dim ErrStr As String = ""
-        fehlsatz2 = 0
+        einheit = 0
 
         ' gitterbereich und punktzahl bestimmen
         gKT.BINTBANA(1 _
                  , FileGitter _
                  , Len(FileGitter) _
-                 , fehlsatz2 _
+                 , einheit _
                  , mBrMin _
                  , mLeMin _
                  , mBrMax _
@@ -126,8 +126,8 @@ Public Class ClsNTV2
 
             Else
                 ' pseudohöhe einstellen
-                Dim nModellIndex As Double = 999999
-                gKT.BINTPSEU(1, nModellIndex, 0, kennung)
+                Dim Schwellenwert As Double = 999999
+                gKT.BINTPSEU(1, Schwellenwert, 0, kennung)
                 If kennung <> 0 Then
 
                     ErrStr = GetErrStr(kennung)

@@ -86,7 +86,7 @@ Public Class ClsOptPrg
     ''' </summary>
     Public ReadOnly Property WithHeader As Boolean
         Get
-            Return (mOutPara And 32) <> 0
+            Return (mOutPara And ClsHoetraPunkt.PARA_OUT_HEADER) <> 0
         End Get
     End Property
 
@@ -315,8 +315,7 @@ Public Class ClsOptPrg
             Else
                 tmpStr2 = "0"
             End If
-            ' In the shown code this is the only place where IsTest can change, because the
-            ' property has no setter.
+            ' This is the only place where IsTest can change, because the property has no setter.
             lpKeyName = "Testversion"
             RetVar = GetPrivateProfileString(lpAppName, lpKeyName, tmpStr2, tmpStr, 260, ini)
             tmpStr2 = Left(tmpStr, RetVar)

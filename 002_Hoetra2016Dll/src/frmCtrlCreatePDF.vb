@@ -113,10 +113,8 @@ Public Class frmCtrlCreatePDF
 
     Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDoc.PrintPage
         'Inhalt drucken ------------------------------------------------
-        Dim g As Graphics = Nothing
-        Dim ActPage As Integer
+        Dim g As Graphics = e.Graphics
 
-        g = e.Graphics
         ' WriteProtokoll draws in millimetres.
         g.PageUnit = Drawing.GraphicsUnit.Millimeter
 
