@@ -104,7 +104,6 @@ Public Class FrmBKG_2_NTV
         If txtBKGein.Text <> "" And txtNTVaus.Text <> "" Then
 
             If chkModFile.Checked Then
-                ModFile = ""
                 'In temp-Datei modifizieren
                 ModFile = IO.Path.GetTempPath & "\" & IO.Path.GetFileName(txtBKGein.Text)
                 strFile = ModBKGFile(txtBKGein.Text, ModFile)
@@ -162,7 +161,6 @@ Public Class FrmBKG_2_NTV
         Dim dblSchwumr As Double
 
         Dim einRaum As Integer
-        Dim ausRaum As Integer
         Dim einFehler As Integer
         Dim ausFehler As Integer
 
@@ -192,10 +190,10 @@ Public Class FrmBKG_2_NTV
             If einFehler > 0 Then
                 FehlerMeld = "Fehler in Satz Nr." & Str(ausFehler) & ": " & GetErrStrByKey(einFehler)
             Else
-                Dim XOld, YOld, HOld, XNew, YNew, HNew As Double
+                Dim brMin, leMin, brMax, leMax, brInt, leInt As Double
                 Dim ZoneOld, ZoneNew As Integer
 
-                Call gKT.BISPPAR(2, XOld, YOld, HOld, XNew, YNew, HNew, ZoneOld, ZoneNew, einFehler)
+                Call gKT.BISPPAR(2, brMin, leMin, brMax, leMax, brInt, leInt, ZoneOld, ZoneNew, einFehler)
 
                 If einFehler > 0 Then
                     FehlerMeld = "Fehler bei der Umrechnung: " & GetErrStrByKey(einFehler)
@@ -204,19 +202,15 @@ Public Class FrmBKG_2_NTV
 
                     ' Multiplying by 3600 gives arc seconds, the unit declared by GS_TYPE
                     ' "SECONDS". For example, 47.5 becomes 171000.
-                    dlevon = XOld * 3600
-                    dbrvon = HOld * 3600
-                    dleint = YNew * 3600
+                    dbrvon = brMin * 3600
+                    dbrbis = brMax * 3600
+                    dbrint = brInt * 3600
 
-                    dlebis = YOld * 3600
-                    dbrbis = XNew * 3600
-                    dbrint = HNew * 3600
+                    dlevon = leMin * 3600
+                    dlebis = leMax * 3600
+                    dleint = leInt * 3600
 
-                    ' Arguments bind by position, and SchreibeNT1M's parameter order is dbrvon,
-                    ' dbrbis, dbrint, dlevon, dlebis, dleint, so the local dlevon arrives as
-                    ' dbrvon, dbrvon as dbrbis, and so on. Renaming or reordering either side
-                    ' changes which value lands in which header field.
-                    SchreibeNT1M(txtSystemStart.Text, txtSystemZiel.Text, dlevon, dbrvon, dleint, dlebis, dbrbis, dbrint)
+                    SchreibeNT1M(txtSystemStart.Text, txtSystemZiel.Text, dbrvon, dbrbis, dbrint, dlevon, dlebis, dleint)
 
                     cmdAbbruch.Text = "Fertig"
 
@@ -609,15 +603,15 @@ schreibFehl:
         Dim iAnzMod As Integer
         Dim dbrmin, dlemin, dbrmax, dlemax As Double
         Dim Schwellenwert As Double
-        Dim tok, mod_model As String
+        Dim bezSysStart, bezSysZiel As String
         Dim filehandle As Integer
 
-        Dim iModell As Integer
-        Dim error_ausg As Integer
+        Dim kennung As Integer
+        Dim fehlsatz As Integer
 
         ' Each buffer is eight characters, and its length is passed next to it.
-        tok = "        "
-        mod_model = "        "
+        bezSysStart = "        "
+        bezSysZiel = "        "
 
 
         filehandle = FreeFile()
@@ -625,18 +619,17 @@ schreibFehl:
         Call gKT.BINTBANA(1, txtNTVaus.Text, Len(txtNTVaus.Text), filehandle _
                           , dbrvon, dlevon, dbrbis, dlebis, dbrint, dleint, iAnzMod _
                           , dbrmin, dlemin, dbrmax, dlemax _
-                          , tok, Len(tok), mod_model, Len(mod_model) _
-                          , iModell, error_ausg)
+                          , bezSysStart, Len(bezSysStart), bezSysZiel, Len(bezSysZiel) _
+                          , kennung, fehlsatz)
 
-        ' BINTBANA returns its error code in iModell and the faulty record in error_ausg.
-        If iModell <> 0 Then
-            MessageBox.Show("NTv2-Gitterdatei: " & vbCrLf & txtNTVaus.Text & vbCrLf & "Fehler in Satz Nr." & Str(error_ausg) & ": " & GetErrStrByKey(iModell), "BKG_2_NTV")
+        If kennung <> 0 Then
+            MessageBox.Show("NTv2-Gitterdatei: " & vbCrLf & txtNTVaus.Text & vbCrLf & "Fehler in Satz Nr." & Str(fehlsatz) & ": " & GetErrStrByKey(kennung), "BKG_2_NTV")
             Return False
         End If
 
         ReDim hoeGit(iAnzMod)
 
-        Call gKT.BINTB1MLES(1, iAnzMod, hoeGit(0), iModell)
+        Call gKT.BINTB1MLES(1, iAnzMod, hoeGit(0), kennung)
 
         'Ergebnis anzeigen
 
@@ -644,7 +637,7 @@ schreibFehl:
 
         'Transformation einzelner Punkte
         Schwellenwert = 999999
-        Call gKT.BINTPSEU(1, Schwellenwert, 0, iModell)
+        Call gKT.BINTPSEU(1, Schwellenwert, 0, kennung)
         Return True
 
     End Function
@@ -660,10 +653,10 @@ schreibFehl:
 
     End Sub
 
-    Private Sub ShowResults2(ByVal strhoe2 As String, ByVal strhoe1 As String, ByVal strfehlkenn As String)
+    Private Sub ShowResults2(ByVal strhoeEin As String, ByVal strhoeAus As String, ByVal strfehlkenn As String)
 
-        LblEingabe.Text = "aus Eingabedatei: " + strhoe2
-        lblAusgabe.Text = "aus Ausgabedatei: " + strhoe1
+        LblEingabe.Text = "aus Eingabedatei: " + strhoeEin
+        lblAusgabe.Text = "aus Ausgabedatei: " + strhoeAus
         LblFehler.Text = "Fehlerkennung: " + strfehlkenn
 
     End Sub
@@ -746,8 +739,8 @@ schreibFehl:
 
         Dim geoBrPun, geoLaPun As Double
         Dim CodeNTV2, CodeBKG As Integer
-        Dim bgh2 As Double
-        Dim bgh1 As Double
+        Dim hoeAus As Double
+        Dim hoeEin As Double
 
 
         If txtGeoB.Text <> "" And txtGeoL.Text <> "" Then
@@ -755,17 +748,17 @@ schreibFehl:
             geoBrPun = ValFort(txtGeoB.Text)
             geoLaPun = ValFort(txtGeoL.Text)
 
-            Call gKT.BISPPUN1(1, hoeGit(0), geoBrPun, geoLaPun, bgh2, CodeNTV2)
+            Call gKT.BISPPUN1(1, hoeGit(0), geoBrPun, geoLaPun, hoeAus, CodeNTV2)
 
             ' When the first routine returns code 8, the point is computed again with BILIPUN1.
             ' Its height and code replace the first ones.
-            If CodeNTV2 = 8 Then Call gKT.BILIPUN1(1, hoeGit(0), geoBrPun, geoLaPun, bgh2, CodeNTV2)
+            If CodeNTV2 = 8 Then Call gKT.BILIPUN1(1, hoeGit(0), geoBrPun, geoLaPun, hoeAus, CodeNTV2)
 
-            Call gKT.BISPPUN1(2, einGit(0), geoBrPun, geoLaPun, bgh1, CodeBKG)
-            If CodeBKG = 8 Then Call gKT.BILIPUN1(2, einGit(0), geoBrPun, geoLaPun, bgh1, CodeBKG)
+            Call gKT.BISPPUN1(2, einGit(0), geoBrPun, geoLaPun, hoeEin, CodeBKG)
+            If CodeBKG = 8 Then Call gKT.BILIPUN1(2, einGit(0), geoBrPun, geoLaPun, hoeEin, CodeBKG)
 
             ' Only the code for the output file is shown. CodeBKG is not displayed.
-            ShowResults2(FormatFort(bgh1, "##0.0000", ""), FormatFort(bgh2, "##0.0000", ""), FormatFort(CodeNTV2, "#0", ""))
+            ShowResults2(FormatFort(hoeEin, "##0.0000", ""), FormatFort(hoeAus, "##0.0000", ""), FormatFort(CodeNTV2, "#0", ""))
 
         Else
             Dim strError As String
