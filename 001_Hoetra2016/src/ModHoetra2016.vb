@@ -119,7 +119,7 @@ Module ModHoetra2016
                                 ByVal KeyTrennzeichen As Integer,
                                 ByVal FileGitter As String,
                                 ByVal FileIn As String,
-                                ByVal FileResult2 As String,
+                                ByVal FileResult As String,
                                 ByVal FileIni As String,
                                 ByVal IsWorkingStep As Boolean,
                                 ByVal WithPKZ As Boolean,
@@ -129,7 +129,7 @@ Module ModHoetra2016
         Dim tmpErrCol As FB712EngToolsLib.clsErrCol
 
         ' The project name comes from the input file, e.g. "C:\Daten\Punkte.dat" gives "Punkte".
-        Dim bdTransName = System.IO.Path.GetFileNameWithoutExtension(FileIn)
+        Dim ProjektName = System.IO.Path.GetFileNameWithoutExtension(FileIn)
 
         Dim allErrCol As New FB712EngToolsLib.clsErrCol
 
@@ -140,7 +140,7 @@ Module ModHoetra2016
         ' once.
         If FileGitter = "" Then allErrCol.AddString("Keine Gitterdatei angegeben")
         If FileIn = "" Then allErrCol.AddString("Keine Eingabedatei angegeben")
-        If FileResult2 = "" Then allErrCol.AddString("Keine Ergebnisdatei angegeben")
+        If FileResult = "" Then allErrCol.AddString("Keine Ergebnisdatei angegeben")
 
         If Hoetra2016Dll.ClsHoetraProjekt.CheckTrennzeichen(KeyTrennzeichen) = False Then allErrCol.AddString("KeyTrennzeichen ungültig: " & KeyTrennzeichen.ToString)
 
@@ -168,14 +168,14 @@ Module ModHoetra2016
         If IsWorkingStep Then
             ' The zone offset only applies to UTM points, so it is cleared for geographic input.
             If Not bIsUTM Then OffSetUTMZone = ""
-            tmpErrCol = ProjektHoetra2016.BerechneMulti(FileGitter, FileIn, FileResult2, bIsUTM, myTrennzeichen, WithPKZ, OffSetUTMZone)
+            tmpErrCol = ProjektHoetra2016.BerechneMulti(FileGitter, FileIn, FileResult, bIsUTM, myTrennzeichen, WithPKZ, OffSetUTMZone)
         Else
             ' This call is not given a result file; the results are written further down, and only
             ' if the calculation did not fail.
             tmpErrCol = ProjektHoetra2016.BerechneMulti(FileGitter, FileIn, bIsUTM, myTrennzeichen)
             If ProjektHoetra2016.Punkte.IsWithHoehe Then
                 ' Points with heights add the suffix "H", e.g. "Punkte" becomes "PunkteH".
-                bdTransName = bdTransName + "H"
+                ProjektName = ProjektName + "H"
             End If
         End If
 
@@ -199,9 +199,9 @@ Module ModHoetra2016
             allErrCol.InsertString("")
             allErrCol.InsertString("Fehler bei der Auswertung mit Hoetra2016")
         Else
-            ProjektHoetra2016.Name = bdTransName
+            ProjektHoetra2016.Name = ProjektName
             If Not IsWorkingStep Then
-                ProjektHoetra2016.Punkte.WriteResults(FileResult2, myTrennzeichen)
+                ProjektHoetra2016.Punkte.WriteResults(FileResult, myTrennzeichen)
             End If
         End If
 
