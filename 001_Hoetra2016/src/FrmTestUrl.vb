@@ -87,11 +87,7 @@ Public Class FrmTestUrl
             Return -1
         End Try
 
-        Try
-            Return 0
-        Catch ex As Exception
-            Return -2
-        End Try
+        Return 0
 
     End Function
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
@@ -111,9 +107,7 @@ Public Class FrmTestUrl
 
     Private Sub FrmTestUrl_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Dim sParam As String = CreateURLPara()
-        Dim sUrl As String
-        sUrl = mUrlBase
-        Me.txtUrl.Text = sUrl
+        Me.txtUrl.Text = mUrlBase
     End Sub
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim h As String
